@@ -290,10 +290,10 @@ Module AppProgramAdmin
         Try
             ' The serial is protected for the current Windows user. Another account, or a value
             ' that is not Base64, lands in the catches below and returns False.
-            Dim serial As String = Text.Encoding.UTF8.GetString(Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(savedSerial), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
+            Dim serial As String = Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(savedSerial), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
             Return AuthenticateDolphin(savedUserId, serial, False)
 
-        Catch ex As Security.Cryptography.CryptographicException
+        Catch ex As System.Security.Cryptography.CryptographicException
             Return False
 
         Catch ex As FormatException
@@ -334,7 +334,7 @@ Module AppProgramAdmin
         If savedToken <> "" Then
             ' The token is protected for the current Windows user. Decrypting it under another
             ' account throws CryptographicException, which the caller catches as a failed check.
-            Return Text.Encoding.UTF8.GetString(Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(savedToken), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
+            Return Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(savedToken), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
 
         ElseIf Not create Then
             Return ""
@@ -345,12 +345,12 @@ Module AppProgramAdmin
         Dim newToken As String
         Dim savedTokenProtected() As Byte
 
-        Using generator As Security.Cryptography.RandomNumberGenerator = Security.Cryptography.RandomNumberGenerator.Create()
+        Using generator As System.Security.Cryptography.RandomNumberGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
             generator.GetBytes(bytes)
         End Using
         ' 32 random bytes become 64 hex characters without separators.
         newToken = BitConverter.ToString(bytes).Replace("-", "")
-        savedTokenProtected = Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(newToken), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser)
+        savedTokenProtected = System.Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(newToken), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)
         RegistryCom.SaveCurrentUserRegistry(REG_USER_INFO, "LicenseDeviceToken", Convert.ToBase64String(savedTokenProtected))
 
         Return newToken
@@ -456,7 +456,7 @@ Module AppProgramAdmin
             ' Credentials are stored only when registering, and only after the reply has passed
             ' every check above.
             If save Then
-                serialProtected = Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(serial), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser)
+                serialProtected = System.Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(serial), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)
                 RegistryCom.SaveCurrentUserRegistry(REG_USER_INFO, "LicenseUserID", userId)
                 RegistryCom.SaveCurrentUserRegistry(REG_USER_INFO, "LicenseSerial", Convert.ToBase64String(serialProtected))
             End If
@@ -496,7 +496,7 @@ Module AppProgramAdmin
         Catch ex As IO.IOException
             Return False
 
-        Catch ex As Security.Cryptography.CryptographicException
+        Catch ex As System.Security.Cryptography.CryptographicException
             Return False
 
         End Try

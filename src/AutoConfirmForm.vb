@@ -1,0 +1,6 @@
+' TODO(issue 8): declared for the build only; the form itself is written under its issue.
+Friend Class AutoConfirmForm
+    Inherits Form
+
+
+End Class

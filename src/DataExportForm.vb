@@ -1,0 +1,6 @@
+' TODO(issue 7): declared for the build only; the form itself is written under its issue.
+Friend Class DataExportForm
+    Inherits Form
+
+
+End Class

@@ -1,0 +1,6 @@
+' TODO(issue 6): declared for the build only; the form itself is written under its issue.
+Friend Class NyukinAutoSetForm
+    Inherits Form
+
+
+End Class
