@@ -11,7 +11,7 @@ Friend Class LoginSetForm
         Dim saved As String = RegistryCom.GetCurrentUserRegistry(REG_LOGIN_SUBKEY, pName, "")
         If saved = "" OrElse pName = "KanyushaNo" Then Return saved
         Try
-            Return Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(saved), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(saved), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
         Catch ex As System.Security.Cryptography.CryptographicException
             Return ""
         Catch ex As FormatException
