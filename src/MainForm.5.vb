@@ -77,6 +77,9 @@ Partial Friend Class MainForm
                 .Font = sampleFont,
                 .TextAlign = ContentAlignment.MiddleCenter
             }
+            ' Under Mono a LinkLabel lays out its text only once it has a handle, and DrawToBitmap
+            ' does not create one.
+            raceLinkPainter.CreateControl()
             raceCheckPainter = New CheckBox With {
                 .Font = sampleFont,
                 .TextAlign = ContentAlignment.MiddleCenter,
