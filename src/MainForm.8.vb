@@ -10,11 +10,12 @@ Partial Class MainForm
   Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
     Try
       Dim logDirPath As String = LogCom.GetLogDirPath()
-      ' A missing folder gets a message instead of a Process.Start failure.
+      ' A missing folder gets a message instead of an opener failure.
       If Not My.Computer.FileSystem.DirectoryExists(logDirPath) Then
         MsgBoxTop("データフォルダがありません。", APP_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
       Else
-        Process.Start(logDirPath)
+        ' The desktop's opener, as for the web pages: Mono's Process.Start of a folder fails.
+        WebCom.WebNavigate1(logDirPath)
       End If
     Catch ex As Exception
       Exception_Shori(ex)

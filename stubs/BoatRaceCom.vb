@@ -108,10 +108,15 @@ Namespace BoatRaceCom
 
     Public Class WebCom
 
-        ''' <summary>Opens the address in the user's browser; nothing for an empty address.</summary>
+        ''' <summary>Opens the address (or folder) with the desktop's opener; nothing for an empty address.</summary>
         Public Sub WebNavigate1(ByVal pUrl As String)
             If String.IsNullOrEmpty(pUrl) Then Return
-            Process.Start(pUrl)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                Process.Start(pUrl)
+            Else
+                ' Mono's shell execute does not reach the desktop's opener, so xdg-open is called.
+                Process.Start(New ProcessStartInfo("xdg-open", """" & pUrl & """") With {.UseShellExecute = False})
+            End If
         End Sub
 
     End Class
