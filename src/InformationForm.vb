@@ -8,7 +8,7 @@ Friend Class InformationForm
 
     ''' <summary>
     ''' The UTF-8 text at pUrl, with its lines ended by CRLF for the text box. A failed download gives
-    ''' a short note instead. MsgTokusen1Form and MsgTokusen2Form read their text through it too.
+    ''' a short note instead.
     ''' </summary>
     Friend Shared Function GetMsgText(ByVal pUrl As String) As String
         Try
@@ -25,15 +25,19 @@ Friend Class InformationForm
         End Try
     End Function
 
+    ''' <summary>The text shown: the start-up notices and the common message.</summary>
+    Protected Overridable Function GetShowText() As String
+        Dim msg As String = ""
+        If StartupCommonNotice <> "" Then msg = msg & StartupCommonNotice & vbCrLf & vbCrLf
+        If StartupIndividualNotice <> "" Then msg = msg & StartupIndividualNotice & vbCrLf & vbCrLf
+        Return msg & GetMsgText(URL_MSG_COM)
+    End Function
+
     Private Sub InformationForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
 
             Me.Icon = My.Resources.SoftIcon
-
-            Dim msg As String = ""
-            If StartupCommonNotice <> "" Then msg = msg & StartupCommonNotice & vbCrLf & vbCrLf
-            If StartupIndividualNotice <> "" Then msg = msg & StartupIndividualNotice & vbCrLf & vbCrLf
-            Me.txtMsg.Text = msg & GetMsgText(URL_MSG_COM)
+            Me.txtMsg.Text = GetShowText()
             Me.txtMsg.Select(0, 0)
 
         Catch ex As Exception

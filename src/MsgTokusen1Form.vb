@@ -1,30 +1,17 @@
 Option Explicit On
 
-''' <summary>特選情報１: the text of URL_MSG_TOKUSEN1, opened by MainForm on a thread of its own.</summary>
+''' <summary>特選情報１: the text of URL_MSG_TOKUSEN1, in the window of the notices; MainForm opens it on a thread of its own.</summary>
 Friend Class MsgTokusen1Form
+    Inherits InformationForm
 
-    Private Sub MsgTokusen1Form_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Try
-
-            Me.Icon = My.Resources.SoftIcon
-            Me.txtMsg.Text = InformationForm.GetMsgText(URL_MSG_TOKUSEN1)
-            Me.txtMsg.Select(0, 0)
-
-        Catch ex As Exception
-            Exception_Shori(ex)
-        End Try
-
+    Public Sub New()
+        MyBase.New()
+        Me.Name = "MsgTokusen1Form"
+        Me.Text = "特選情報１"
     End Sub
 
-    Private Sub cmdClose_Click(sender As System.Object, e As System.EventArgs) Handles cmdClose.Click
-        Try
-
-            Me.Close()
-
-        Catch ex As Exception
-            Exception_Shori(ex)
-        End Try
-
-    End Sub
+    Protected Overrides Function GetShowText() As String
+        Return GetMsgText(URL_MSG_TOKUSEN1)
+    End Function
 
 End Class
