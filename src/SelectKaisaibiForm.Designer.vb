@@ -14,7 +14,7 @@ Partial Class SelectKaisaibiForm
 	End Sub
 	'Windows フォーム デザイナで必要です。
 	Private components As System.ComponentModel.IContainer
-	Friend WithEvents calKaisaibi As System.Windows.Forms.MonthCalendar
+	Friend WithEvents dtpKaisaibi As System.Windows.Forms.DateTimePicker
 	Friend WithEvents cmdOK As System.Windows.Forms.Button
 	Friend WithEvents cmdCancel As System.Windows.Forms.Button
 	'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
@@ -22,22 +22,25 @@ Partial Class SelectKaisaibiForm
 	'コード エディタを使って変更しないでください。
 	<System.Diagnostics.DebuggerStepThrough()>
 	Private Sub InitializeComponent()
-		Me.calKaisaibi = New System.Windows.Forms.MonthCalendar()
+		Me.dtpKaisaibi = New System.Windows.Forms.DateTimePicker()
 		Me.cmdOK = New System.Windows.Forms.Button()
 		Me.cmdCancel = New System.Windows.Forms.Button()
 		Me.SuspendLayout()
 		'
-		'calKaisaibi
+		'dtpKaisaibi
 		'
-		Me.calKaisaibi.Location = New System.Drawing.Point(12, 12)
-		Me.calKaisaibi.MaxSelectionCount = 1
-		Me.calKaisaibi.Name = "calKaisaibi"
-		Me.calKaisaibi.TabIndex = 0
+		Me.dtpKaisaibi.CustomFormat = "yyyy年MM月dd日"
+		Me.dtpKaisaibi.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+		Me.dtpKaisaibi.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+		Me.dtpKaisaibi.Location = New System.Drawing.Point(40, 16)
+		Me.dtpKaisaibi.Name = "dtpKaisaibi"
+		Me.dtpKaisaibi.Size = New System.Drawing.Size(150, 20)
+		Me.dtpKaisaibi.TabIndex = 0
 		'
 		'cmdOK
 		'
 		Me.cmdOK.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-		Me.cmdOK.Location = New System.Drawing.Point(70, 190)
+		Me.cmdOK.Location = New System.Drawing.Point(26, 54)
 		Me.cmdOK.Name = "cmdOK"
 		Me.cmdOK.Size = New System.Drawing.Size(80, 30)
 		Me.cmdOK.TabIndex = 1
@@ -47,7 +50,7 @@ Partial Class SelectKaisaibiForm
 		'cmdCancel
 		'
 		Me.cmdCancel.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-		Me.cmdCancel.Location = New System.Drawing.Point(156, 190)
+		Me.cmdCancel.Location = New System.Drawing.Point(112, 54)
 		Me.cmdCancel.Name = "cmdCancel"
 		Me.cmdCancel.Size = New System.Drawing.Size(80, 30)
 		Me.cmdCancel.TabIndex = 2
@@ -59,8 +62,8 @@ Partial Class SelectKaisaibiForm
 		Me.AcceptButton = Me.cmdOK
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
 		Me.CancelButton = Me.cmdCancel
-		Me.ClientSize = New System.Drawing.Size(248, 232)
-		Me.Controls.Add(Me.calKaisaibi)
+		Me.ClientSize = New System.Drawing.Size(204, 96)
+		Me.Controls.Add(Me.dtpKaisaibi)
 		Me.Controls.Add(Me.cmdOK)
 		Me.Controls.Add(Me.cmdCancel)
 		Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle

@@ -25,7 +25,7 @@ Friend Class SelectKaisaibiForm
 
             Dim wDate As Date
             If Date.TryParseExact(_Kaisaibi, "yyyyMMdd", Nothing, Globalization.DateTimeStyles.None, wDate) Then
-                Me.calKaisaibi.SetDate(wDate)
+                Me.dtpKaisaibi.Value = wDate
             End If
 
         Catch ex As Exception
@@ -37,7 +37,7 @@ Friend Class SelectKaisaibiForm
     Private Sub cmdOK_Click(sender As System.Object, e As System.EventArgs) Handles cmdOK.Click
         Try
 
-            _Kaisaibi = Me.calKaisaibi.SelectionStart.ToString("yyyyMMdd")
+            _Kaisaibi = Me.dtpKaisaibi.Value.ToString("yyyyMMdd")
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
 

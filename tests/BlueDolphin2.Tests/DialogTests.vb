@@ -132,7 +132,7 @@ Public Class DialogTests
         Assert.True(Cell("chkKaijyo", 1).Enabled)
 
         Answer(Of SelectKaisaibiForm)(Sub(f)
-                                          f.calKaisaibi.SetDate(New Date(2026, 12, 16))
+                                          f.dtpKaisaibi.Value = New Date(2026, 12, 16)
                                           f.cmdOK.PerformClick()
                                       End Sub)
         Click("ToolStripButtonDate_Click")
