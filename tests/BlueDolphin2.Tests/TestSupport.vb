@@ -67,7 +67,15 @@ Public Module TestEnv
         Catch ex As ArgumentException
         End Try
         Dim appDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "BlueDolphin2")
-        If Directory.Exists(appDir) Then Directory.Delete(appDir, True)
+        ' A download that an earlier test started may still be writing its log line.
+        For attempt As Integer = 1 To 20
+            Try
+                If Directory.Exists(appDir) Then Directory.Delete(appDir, True)
+                Exit For
+            Catch ex As IOException
+                Thread.Sleep(100)
+            End Try
+        Next
         BlueDolphin2.AppProgramAdmin.AutoRunningFlg = "0"
     End Sub
 
