@@ -34,6 +34,8 @@ Public Class AutoRunTests
 
     ''' <summary>A race with its deadline and the six boats' national win rates (boat 1 first).</summary>
     Private Shared Sub Race(ByVal day As String, ByVal no As String, ByVal raceNo As Integer, ByVal shimekiri As String, ParamArray rates() As Double)
+        ' With the day's KaisaiInfo in place ConfirmData downloads no programme over these rows.
+        Sql("INSERT OR IGNORE INTO KaisaiInfo (kaisaibi, kaijyoNo) VALUES (@p0, @p1)", day, no)
         Sql("INSERT INTO RaceInfo (kaisaibi, kaijyoNo, raceNo, denwaShimekiri) VALUES (@p0, @p1, @p2, @p3)", day, no, raceNo, shimekiri)
         For b As Integer = 1 To 6
             Sql("INSERT INTO ShussoHyo (kaisaibi, kaijyoNo, raceNo, teiban, zenkokuShoritsu) VALUES (@p0, @p1, @p2, @p3, @p4)", day, no, raceNo, b, rates(b - 1))
