@@ -143,7 +143,6 @@ Partial Class AutoForm
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
 		Me.BackColor = System.Drawing.SystemColors.Control
 		Me.ClientSize = New System.Drawing.Size(600, 474)
-		Me.ControlBox = False
 		Me.Controls.Add(Me.lstLog)
 		Me.Controls.Add(Me.lvwTohyo)
 		Me.Controls.Add(Me.lblSummary)

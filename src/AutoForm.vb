@@ -61,9 +61,9 @@ Friend Class AutoForm
         Try
 
             _StopFlg = True
-            If _Cancel IsNot Nothing Then _Cancel.Cancel()
             Me.cmdStop.Enabled = False
             AddLog("停止します。")
+            If _Cancel IsNot Nothing Then _Cancel.Cancel()
 
         Catch ex As Exception
             Exception_Shori(ex)
@@ -75,6 +75,18 @@ Friend Class AutoForm
         Try
 
             Me.Close()
+
+        Catch ex As Exception
+            Exception_Shori(ex)
+        End Try
+
+    End Sub
+
+    Private Sub AutoForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        Try
+
+            '運転中は閉じない（停止ボタンで終了してから閉じる）
+            If Not Me.cmdClose.Enabled Then e.Cancel = True
 
         Catch ex As Exception
             Exception_Shori(ex)
