@@ -23,21 +23,27 @@ Public Class StandInServer
         dataDir = Path.GetFullPath(pDataDir)
     End Sub
 
-    ''' <summary>Starts both servers on the loopback address; throws when a port is taken.</summary>
-    Public Shared Function Start(ByVal pDataDir As String) As StandInServer
+    ''' <summary>
+    ''' Starts the servers on the loopback address: the licence server on pLicensePort unless it is 0,
+    ''' the data server on pDataPort (0: any free port, see DataPort). Throws when a port is taken.
+    ''' </summary>
+    Public Shared Function Start(ByVal pDataDir As String, Optional ByVal pLicensePort As Integer = LICENSE_PORT, Optional ByVal pDataPort As Integer = DATA_PORT) As StandInServer
         Dim server As New StandInServer(pDataDir)
-        server.Listen(LICENSE_PORT, AddressOf server.AnswerLicense)
-        server.Listen(DATA_PORT, AddressOf server.AnswerData)
+        If pLicensePort <> 0 Then server.Listen(pLicensePort, AddressOf server.AnswerLicense)
+        server.DataPort = server.Listen(pDataPort, AddressOf server.AnswerData)
         Return server
     End Function
 
-    Private Sub Listen(ByVal port As Integer, ByVal answer As Func(Of String, String, Byte()))
+    Public Property DataPort As Integer
+
+    Private Function Listen(ByVal port As Integer, ByVal answer As Func(Of String, String, Byte())) As Integer
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         listeners.Add(listener)
         Dim loopThread As New Thread(Sub() AcceptLoop(listener, answer)) With {.IsBackground = True}
         loopThread.Start()
-    End Sub
+        Return CType(listener.LocalEndpoint, IPEndPoint).Port
+    End Function
 
     Private Sub AcceptLoop(ByVal listener As TcpListener, ByVal answer As Func(Of String, String, Byte()))
         Do

@@ -35,12 +35,18 @@ Public Module TestEnv
 
     Public Sub Init()
         If _dataDir IsNot Nothing Then Return
-        _dataDir = Path.Combine(Path.GetTempPath(), "bluedolphin2-tests-data")
+        _dataDir = Path.Combine(Path.GetTempPath(), "bluedolphin2-tests-data-" & Process.GetCurrentProcess().Id)
         If Directory.Exists(_dataDir) Then Directory.Delete(_dataDir, True)
         CopyDir(Path.Combine(RepoDir, "stubs", "data"), _dataDir)
-        server = StandInServer.Start(_dataDir)
+        ' The data server takes a free port, so test runs side by side do not meet. The licence server
+        ' must be on 8815; when another stand-in holds it, that one answers the same NDATA.
+        Try
+            server = StandInServer.Start(_dataDir)
+        Catch ex As Sockets.SocketException
+            server = StandInServer.Start(_dataDir, 0, 0)
+        End Try
         ' As the README's start sets http_proxy: the data server answers for the data host.
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & StandInServer.DATA_PORT, True)
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & server.DataPort, True)
     End Sub
 
     Private Sub CopyDir(ByVal src As String, ByVal dst As String)
