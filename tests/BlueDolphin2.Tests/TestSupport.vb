@@ -62,17 +62,14 @@ Public Module TestEnv
     ''' <summary>Drops the registry values, database and logs that earlier tests left.</summary>
     Public Sub ResetUserData()
         Init()
-        Try
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\OOT\BlueDolphin2", False)
-        Catch ex As ArgumentException
-        End Try
         Dim appDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "BlueDolphin2")
-        ' A download that an earlier test started may still be writing its log line.
+        ' A download that an earlier test started may still be writing its log line or settings.
         For attempt As Integer = 1 To 20
             Try
+                Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\OOT\BlueDolphin2", False)
                 If Directory.Exists(appDir) Then Directory.Delete(appDir, True)
                 Exit For
-            Catch ex As IOException
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is InvalidOperationException
                 Thread.Sleep(100)
             End Try
         Next
