@@ -21,7 +21,7 @@ Friend Class AutoConfirmForm
             Else
                 Me.lblKenshu.Text = "3連単"
             End If
-            Me.lblKingaku.Text = FormatNumber(Val(RegistryCom.GetCurrentUserRegistry(subKey, "Kingaku", "0")), 0) & " 円"
+            Me.lblKingaku.Text = FormatNumber(Val(RegistryCom.GetCurrentUserRegistry(subKey, "Kingaku", "100")), 0) & " 円"
 
             '投票口座
             Me.lblKanyushaNo.Text = LoginSetForm.GetLoginValue("KanyushaNo")

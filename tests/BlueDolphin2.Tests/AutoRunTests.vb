@@ -128,6 +128,40 @@ Public Class AutoRunTests
         Assert.Equal(1000L - 600L, AppProgramAdmin.BoatRaceBet.GetZandaka())
     End Sub
 
+    ''' <summary>AutoConfirmForm's plan, bet type and stake, as the live run's confirmation shows them.</summary>
+    Private Shared Function Confirm() As String
+        Dim shown As String = Nothing
+        Ui.Reset()
+        Ui.OnDialog(Function(f)
+                        Dim c As AutoConfirmForm = TryCast(f, AutoConfirmForm)
+                        If c Is Nothing Then Return False
+                        shown = c.lblPlan.Text & "|" & c.lblKenshu.Text & "|" & c.lblKingaku.Text
+                        c.cmdCancel.PerformClick()
+                        Return True
+                    End Function)
+        Ui.Run(Sub()
+                   Using c As New AutoConfirmForm()
+                       c.ShowDialog()
+                   End Using
+               End Sub)
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub ConfirmationShowsTheStakeTheRunBets()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\OOT\BlueDolphin2\" & AppProgramAdmin.REG_AUTOSET_CUSTOM_SUBKEY, True).DeleteValue("Kingaku")
+        Reg(AppProgramAdmin.REG_AUTOSET_COM_SUBKEY, "AutoMode", "1")
+        Venue("01", "1", "100000000000")
+        Race("20250301", "01", 1, "1500", 6.0, 5.0, 4.0, 3.0, 2.0, 1.0)
+
+        Assert.Equal("お客様設定|3連単|100 円", Confirm())
+        Assert.Equal({"3連単 1-2-3|100"}, RunAuto("20250301", "20250301").Select(Function(l) String.Join("|", l.Split("|"c).Skip(3).Take(2))))
+        Reg(AppProgramAdmin.REG_AUTOSET_COM_SUBKEY, "AutoSetPlan", "1")
+        Reg(AppProgramAdmin.REG_AUTOSET_OSUSUME_SUBKEY, "Kenshu", "2")
+        Reg(AppProgramAdmin.REG_AUTOSET_OSUSUME_SUBKEY, "Kingaku", "500")
+        Assert.Equal("お勧め設定|2連単|500 円", Confirm())
+    End Sub
+
     <Fact>
     Public Sub ShushiListsEachDayAndTheTotalFromTheBetsAndResults()
         For Each bet As Object() In {New Object() {"20250301", 1, "1-2-3", 200}, New Object() {"20250301", 2, "1-2-3", 200}, New Object() {"20250302", 1, "4-5-6", 100}}
