@@ -1,12 +1,18 @@
-' Stand-ins for the two servers BlueDolphin2 talks to, which cannot be had here:
+' Stand-ins for the three servers BlueDolphin2 talks to, which cannot be had here:
 ' - the licence server on 127.0.0.1:8815 (App.config's CommanderLicenseUrl). It answers every
 '   request with NDATA: it always refuses, stores nothing and grants nothing.
 ' - the race-data server on port 8816, used by the program as its HTTP proxy: it serves
 '   http://<any host>/kyotei/... from the data folder by path, 404 when a file is absent.
-' Start: mono StandIn.exe [data folder] (default: the stubs/data folder beside this project).
+' - the mail server smtp.support-desk.example:587 (an /etc/hosts line points the name at 127.0.0.1).
+'   It offers STARTTLS with its own certificate (smtp.support-desk.example.crt/.pfx beside this file),
+'   takes any AUTH LOGIN or PLAIN, and writes each message as the client sent it to a .eml file.
+' Start: mono StandIn.exe [data folder] [mail folder] (defaults: the stubs/data folder beside this
+' project, and the folder mail beside the data folder).
 Imports System.IO
 Imports System.Net
+Imports System.Net.Security
 Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
 Imports System.Text
 Imports System.Threading
 
@@ -15,8 +21,11 @@ Public Class StandInServer
 
     Public Const LICENSE_PORT As Integer = 8815
     Public Const DATA_PORT As Integer = 8816
+    Public Const MAIL_PORT As Integer = 587
 
     Private ReadOnly dataDir As String
+    Private certificate As X509Certificate2
+    Private mailCount As Integer
     Private ReadOnly listeners As New List(Of TcpListener)
 
     Private Sub New(ByVal pDataDir As String)
@@ -25,27 +34,41 @@ Public Class StandInServer
 
     ''' <summary>
     ''' Starts the servers on the loopback address: the licence server on pLicensePort unless it is 0,
-    ''' the data server on pDataPort (0: any free port, see DataPort). Throws when a port is taken.
+    ''' the data server on pDataPort (0: any free port, see DataPort), the mail server on pMailPort
+    ''' unless it is 0, writing to pMailDir (default: mail beside the data folder). Throws when a port
+    ''' is taken.
     ''' </summary>
-    Public Shared Function Start(ByVal pDataDir As String, Optional ByVal pLicensePort As Integer = LICENSE_PORT, Optional ByVal pDataPort As Integer = DATA_PORT) As StandInServer
+    Public Shared Function Start(ByVal pDataDir As String, Optional ByVal pLicensePort As Integer = LICENSE_PORT, Optional ByVal pDataPort As Integer = DATA_PORT, Optional ByVal pMailPort As Integer = MAIL_PORT, Optional ByVal pMailDir As String = Nothing) As StandInServer
         Dim server As New StandInServer(pDataDir)
-        If pLicensePort <> 0 Then server.Listen(pLicensePort, AddressOf server.AnswerLicense)
-        server.DataPort = server.Listen(pDataPort, AddressOf server.AnswerData)
+        If pLicensePort <> 0 Then server.Listen(pLicensePort, Sub(c) server.Serve(c, AddressOf server.AnswerLicense))
+        server.DataPort = server.Listen(pDataPort, Sub(c) server.Serve(c, AddressOf server.AnswerData))
+        server.MailDir = Path.GetFullPath(If(pMailDir, Path.Combine(server.dataDir, "..", "mail")))
+        If pMailPort <> 0 Then
+            Using pfx As Stream = GetType(StandInServer).Assembly.GetManifestResourceStream("smtp.support-desk.example.pfx"), bytes As New MemoryStream()
+                pfx.CopyTo(bytes)
+                server.certificate = New X509Certificate2(bytes.ToArray(), "")
+            End Using
+            Directory.CreateDirectory(server.MailDir)
+            server.Listen(pMailPort, AddressOf server.ServeMail)
+        End If
         Return server
     End Function
 
     Public Property DataPort As Integer
 
-    Private Function Listen(ByVal port As Integer, ByVal answer As Func(Of String, String, Byte())) As Integer
+    ''' <summary>The folder the mail server writes its .eml files to.</summary>
+    Public Property MailDir As String
+
+    Private Function Listen(ByVal port As Integer, ByVal serveClient As Action(Of TcpClient)) As Integer
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         listeners.Add(listener)
-        Dim loopThread As New Thread(Sub() AcceptLoop(listener, answer)) With {.IsBackground = True}
+        Dim loopThread As New Thread(Sub() AcceptLoop(listener, serveClient)) With {.IsBackground = True}
         loopThread.Start()
         Return CType(listener.LocalEndpoint, IPEndPoint).Port
     End Function
 
-    Private Sub AcceptLoop(ByVal listener As TcpListener, ByVal answer As Func(Of String, String, Byte()))
+    Private Sub AcceptLoop(ByVal listener As TcpListener, ByVal serveClient As Action(Of TcpClient))
         Do
             Dim client As TcpClient
             Try
@@ -53,7 +76,7 @@ Public Class StandInServer
             Catch ex As Exception
                 Return
             End Try
-            ThreadPool.QueueUserWorkItem(Sub() Serve(client, answer))
+            ThreadPool.QueueUserWorkItem(Sub() serveClient(client))
         Loop
     End Sub
 
@@ -92,14 +115,89 @@ Public Class StandInServer
     End Sub
 
     Private Shared Function ReadLine(ByVal stream As Stream) As String
+        Dim bytes As Byte() = ReadLineBytes(stream)
+        Return If(bytes Is Nothing, Nothing, Encoding.ASCII.GetString(bytes))
+    End Function
+
+    ''' <summary>One line without its CR LF; Nothing when the stream ends first.</summary>
+    Private Shared Function ReadLineBytes(ByVal stream As Stream) As Byte()
         Dim bytes As New List(Of Byte)
         Do
             Dim b As Integer = stream.ReadByte()
-            If b < 0 OrElse b = 10 Then Exit Do
+            If b < 0 Then Return If(bytes.Count = 0, Nothing, bytes.ToArray())
+            If b = 10 Then Exit Do
             If b <> 13 Then bytes.Add(CByte(b))
         Loop
-        Return Encoding.ASCII.GetString(bytes.ToArray())
+        Return bytes.ToArray()
     End Function
+
+    ''' <summary>One SMTP session: EHLO, STARTTLS, AUTH, MAIL, RCPT, DATA (written to a .eml file), QUIT.</summary>
+    Private Sub ServeMail(ByVal client As TcpClient)
+        Try
+            Using client
+                Dim stream As Stream = client.GetStream()
+                stream.ReadTimeout = 30000
+                Dim reply = Sub(text As String)
+                                Dim bytes As Byte() = Encoding.ASCII.GetBytes(text & vbCrLf)
+                                stream.Write(bytes, 0, bytes.Length)
+                                stream.Flush()
+                            End Sub
+                reply("220 smtp.support-desk.example ESMTP stand-in")
+                Do
+                    Dim line As String = ReadLine(stream)
+                    If line Is Nothing Then Exit Do
+                    Dim words() As String = line.Split(" "c)
+                    Select Case words(0).ToUpperInvariant()
+                        Case "EHLO", "HELO"
+                            reply("250-smtp.support-desk.example" & If(TypeOf stream Is SslStream, "", vbCrLf & "250-STARTTLS") & vbCrLf & "250 AUTH LOGIN PLAIN")
+                        Case "STARTTLS"
+                            reply("220 Ready to start TLS")
+                            Dim tls As New SslStream(stream)
+                            tls.AuthenticateAsServer(certificate)
+                            stream = tls
+                        Case "AUTH"
+                            ' Any account is taken: the answers are read and not checked.
+                            If words.Length < 3 Then
+                                If words(1).ToUpperInvariant() = "LOGIN" Then
+                                    reply("334 VXNlcm5hbWU6")
+                                    ReadLine(stream)
+                                    reply("334 UGFzc3dvcmQ6")
+                                Else
+                                    reply("334 ")
+                                End If
+                                ReadLine(stream)
+                            ElseIf words(1).ToUpperInvariant() = "LOGIN" Then
+                                reply("334 UGFzc3dvcmQ6")
+                                ReadLine(stream)
+                            End If
+                            reply("235 2.7.0 Authentication successful")
+                        Case "MAIL", "RCPT", "RSET", "NOOP"
+                            reply("250 OK")
+                        Case "DATA"
+                            reply("354 End data with <CR><LF>.<CR><LF>")
+                            Dim message As New MemoryStream()
+                            Do
+                                Dim data As Byte() = ReadLineBytes(stream)
+                                If data Is Nothing OrElse (data.Length = 1 AndAlso data(0) = AscW("."c)) Then Exit Do
+                                ' A line the client began with a dot was sent with one more.
+                                Dim skip As Integer = If(data.Length > 1 AndAlso data(0) = AscW("."c), 1, 0)
+                                message.Write(data, skip, data.Length - skip)
+                                message.Write({13, 10}, 0, 2)
+                            Loop
+                            File.WriteAllBytes(Path.Combine(MailDir, Now.ToString("yyyyMMdd-HHmmss-") & Interlocked.Increment(mailCount) & ".eml"), message.ToArray())
+                            reply("250 OK queued")
+                        Case "QUIT"
+                            reply("221 Bye")
+                            Exit Do
+                        Case Else
+                            reply("502 Command not implemented")
+                    End Select
+                Loop
+            End Using
+        Catch ex As Exception
+            Console.Error.WriteLine("StandIn mail: " & ex.Message)
+        End Try
+    End Sub
 
     Private Function AnswerLicense(ByVal method As String, ByVal target As String) As Byte()
         Return Encoding.UTF8.GetBytes("NDATA")
@@ -126,8 +224,9 @@ Module StandIn
 
     Sub Main(ByVal args() As String)
         Dim dataDir As String = If(args.Length > 0, args(0), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "data"))
-        StandInServer.Start(dataDir)
-        Console.WriteLine("StandIn: licence server on 127.0.0.1:" & StandInServer.LICENSE_PORT & " (always NDATA), data server on 127.0.0.1:" & StandInServer.DATA_PORT & " serving " & Path.GetFullPath(dataDir))
+        Dim server As StandInServer = StandInServer.Start(dataDir, pMailDir:=If(args.Length > 1, args(1), Nothing))
+        Console.WriteLine("StandIn: licence server on 127.0.0.1:" & StandInServer.LICENSE_PORT & " (always NDATA), data server on 127.0.0.1:" & StandInServer.DATA_PORT & " serving " & Path.GetFullPath(dataDir) &
+                          ", mail server on 127.0.0.1:" & StandInServer.MAIL_PORT & " writing to " & server.MailDir)
         Thread.Sleep(Timeout.Infinite)
     End Sub
 

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Data.SQLite
 Imports System.Reflection
 Imports BlueDolphin2
@@ -58,8 +59,10 @@ Public Class AutoRunTests
     End Function
 
     <Fact>
-    Public Sub TestModeSingleDayBetsTheTopRatedBoatsAndStoresThemWithPayouts()
+    Public Sub TestModeSingleDayBetsTheTopRatedBoatsAndStoresThemWithPayoutsAndMailsTheSummary()
         Reg(AppProgramAdmin.REG_AUTOSET_COM_SUBKEY, "AutoMode", "1")
+        Reg(AppProgramAdmin.REG_MAIL_SUBKEY, "MailFlg", "1")
+        Reg(AppProgramAdmin.REG_MAIL_SUBKEY, "MailAddress", "taro@example.jp")
         Venue("01", "1", "110000000000")
         Race("20250301", "01", 1, "1500", 5.0, 7.1, 6.2, 3.0, 4.0, 2.0)
         Race("20250301", "01", 2, "1530", 6.0, 5.0, 4.0, 3.0, 2.0, 1.0)
@@ -70,6 +73,10 @@ Public Class AutoRunTests
         Assert.Equal({"2025/03/01|桐生|1R|3連単 2-3-1|200|2,460", "2025/03/01|桐生|2R|3連単 1-2-3|200|0"}, RunAuto("20250301", "20250301"))
         Assert.Equal(2L, Sql("SELECT COUNT(*) FROM TohyoRireki WHERE kaisaibi='20250301' AND kaijyoNo='01' AND autoMode='1' AND kenshu='1' AND kingaku=200"))
         Assert.Equal("2-3-1", Sql("SELECT kumiban FROM TohyoRireki WHERE raceNo=1"))
+        Dim mail As String = Assert.Single(TestEnv.Mails())
+        Assert.Contains("To: taro@example.jp", mail)
+        Assert.Contains("投票数：2件" & vbCrLf & "投票金額：400円" & vbCrLf & "払戻金額：2,460円", mail)
+        Assert.Contains("自動運転：結果をメールで送信しました。", File.ReadAllText(Path.Combine(AppProgramAdmin.LogCom.GetLogDirPath(), Format(Now, "yyyyMMdd") & ".log")))
     End Sub
 
     <Fact>

@@ -142,9 +142,13 @@ Public Class MainGridTests
         Dim errorLog As String = Path.Combine(AppProgramAdmin.LogCom.GetLogDirPath(), "Error.log")
         AppProgramAdmin.Exception_Shori(New InvalidOperationException("grid failure"))
         Assert.Contains("grid failure", File.ReadAllText(errorLog))
+        Dim mail As String = Assert.Single(TestEnv.Mails())
+        Assert.Contains("To: " & AppProgramAdmin.ERR_MAIL_ADD_TO, mail)
+        Assert.Contains("grid failure", mail)
 
         AppProgramAdmin.Exception_Shori(New Exception("加入者番号を入力してください。"))
         Assert.DoesNotContain("加入者番号", File.ReadAllText(errorLog))
+        Assert.Single(TestEnv.Mails())
 
         AppProgramAdmin.AutoRunningFlg = "1"
         AppProgramAdmin.Exception_Shori(New Exception("during the run"))

@@ -39,11 +39,12 @@ Public Module TestEnv
         If Directory.Exists(_dataDir) Then Directory.Delete(_dataDir, True)
         CopyDir(Path.Combine(RepoDir, "stubs", "data"), _dataDir)
         ' The data server takes a free port, so test runs side by side do not meet. The licence server
-        ' must be on 8815; when another stand-in holds it, that one answers the same NDATA.
+        ' must be on 8815 and the mail server on 587; when another stand-in holds them, that one answers
+        ' the same NDATA, and the mails land in its folder, not in this run's.
         Try
-            server = StandInServer.Start(_dataDir)
+            server = StandInServer.Start(_dataDir, pMailDir:=_dataDir & "-mail")
         Catch ex As Sockets.SocketException
-            server = StandInServer.Start(_dataDir, 0, 0)
+            server = StandInServer.Start(_dataDir, 0, 0, 0, _dataDir & "-mail")
         End Try
         ' As the README's start sets http_proxy: the data server answers for the data host.
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & server.DataPort, True)
@@ -59,7 +60,18 @@ Public Module TestEnv
         Next
     End Sub
 
-    ''' <summary>Drops the registry values, database and logs that earlier tests left.</summary>
+    ''' <summary>The mails the mail stand-in received, oldest first, each with its text decoded.</summary>
+    Public Function Mails() As List(Of String)
+        Init()
+        Return Directory.GetFiles(server.MailDir, "*.eml").OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Select(
+            Function(f)
+                Dim parts() As String = File.ReadAllText(f).Split({vbCrLf & vbCrLf}, 2, StringSplitOptions.None)
+                If Not parts(0).Contains("Content-Transfer-Encoding: base64") Then Return parts(0) & vbCrLf & vbCrLf & parts(1)
+                Return parts(0) & vbCrLf & vbCrLf & System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(parts(1)))
+            End Function).ToList()
+    End Function
+
+    ''' <summary>Drops the registry values, database, logs and mails that earlier tests left.</summary>
     Public Sub ResetUserData()
         Init()
         Dim appDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "BlueDolphin2")
@@ -68,6 +80,9 @@ Public Module TestEnv
             Try
                 Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\OOT\BlueDolphin2", False)
                 If Directory.Exists(appDir) Then Directory.Delete(appDir, True)
+                For Each mail As String In Directory.GetFiles(server.MailDir)
+                    File.Delete(mail)
+                Next
                 Exit For
             Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is InvalidOperationException
                 Thread.Sleep(100)
