@@ -43,12 +43,12 @@ Public Class StandInServer
         If pLicensePort <> 0 Then server.Listen(pLicensePort, Sub(c) server.Serve(c, AddressOf server.AnswerLicense))
         server.DataPort = server.Listen(pDataPort, Sub(c) server.Serve(c, AddressOf server.AnswerData))
         server.MailDir = Path.GetFullPath(If(pMailDir, Path.Combine(server.dataDir, "..", "mail")))
+        Directory.CreateDirectory(server.MailDir)
         If pMailPort <> 0 Then
             Using pfx As Stream = GetType(StandInServer).Assembly.GetManifestResourceStream("smtp.support-desk.example.pfx"), bytes As New MemoryStream()
                 pfx.CopyTo(bytes)
                 server.certificate = New X509Certificate2(bytes.ToArray(), "")
             End Using
-            Directory.CreateDirectory(server.MailDir)
             server.Listen(pMailPort, AddressOf server.ServeMail)
         End If
         Return server

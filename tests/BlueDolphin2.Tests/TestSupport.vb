@@ -60,10 +60,10 @@ Public Module TestEnv
         Next
     End Sub
 
-    ''' <summary>The mails the mail stand-in received, oldest first, each with its text decoded.</summary>
+    ''' <summary>The mails the mail stand-in received, each with its text decoded.</summary>
     Public Function Mails() As List(Of String)
         Init()
-        Return Directory.GetFiles(server.MailDir, "*.eml").OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Select(
+        Return Directory.GetFiles(server.MailDir, "*.eml").Select(
             Function(f)
                 Dim parts() As String = File.ReadAllText(f).Split({vbCrLf & vbCrLf}, 2, StringSplitOptions.None)
                 If Not parts(0).Contains("Content-Transfer-Encoding: base64") Then Return parts(0) & vbCrLf & vbCrLf & parts(1)
