@@ -54,7 +54,7 @@ Partial Friend Class MainForm
             'レース情報＋開催情報
             sql.Clear()
             ' This is a LEFT JOIN, so a race is loaded even without a KaisaiInfo row for its venue
-            ' and date. Title and nichime then come back as DBNull.
+            ' and date. Title and nichime then come back as DBNull and are read as "".
             sql.Append("SELECT RaceInfo.*,KaisaiInfo.nichime,KaisaiInfo.title from RaceInfo LEFT JOIN KaisaiInfo ON")
             sql.Append(" (RaceInfo.kaisaibi = KaisaiInfo.kaisaibi)")
             sql.Append(" AND (RaceInfo.kaijyoNo = KaisaiInfo.kaijyoNo)")
@@ -88,8 +88,8 @@ Partial Friend Class MainForm
                             With BangumiInfo(RaceinfoCount)
                                 .kaijyoNo = dt.Rows(ii)("kaijyoNo")
                                 .kaijyoName = BoatRaceInfo.GetKaijyoName(.kaijyoNo)
-                                .title = Trim(dt.Rows(ii)("title"))
-                                WrkNichime = Trim(dt.Rows(ii)("nichime"))
+                                .title = Trim(dt.Rows(ii)("title").ToString)
+                                WrkNichime = Trim(dt.Rows(ii)("nichime").ToString)
 
                                 ' A non-numeric day becomes "0". The recent-results average below
                                 ' then takes no earlier days, because "0" is not greater than "1".
@@ -101,7 +101,7 @@ Partial Friend Class MainForm
                                 If .nichime = "1" Then
                                     .nichimeMoji = "初日"
                                 Else
-                                    .nichimeMoji = Trim(dt.Rows(ii)("nichime")) & "日目"
+                                    .nichimeMoji = Trim(dt.Rows(ii)("nichime").ToString) & "日目"
                                 End If
                                 .raceNo = dt.Rows(ii)("raceNo")
                                 .raceName = Trim(dt.Rows(ii)("raceName"))
@@ -269,12 +269,13 @@ Partial Friend Class MainForm
 
                                                     .yoseiki = TypeChangeCom.byte2str(Result1, 196, 3)
                                                     ' These four digits hold hundredths, for example
-                                                    ' "0650" gives 6.50. A blank or non-digit field
-                                                    ' makes CDec throw and ends the whole load.
-                                                    .zenkokuKibShoRitsu = Format(Decimal.Divide(CDec(TypeChangeCom.byte2str(Result1, 55, 4)), 100), "0.00")
+                                                    ' "0650" gives 6.50. A blank field, as for a newly
+                                                    ' registered racer, gives 0.00.
+                                                    .zenkokuKibShoRitsu = Format(Decimal.Divide(CDec(Val(TypeChangeCom.byte2str(Result1, 55, 4))), 100), "0.00")
                                                     ' These three digits hold hundredths of a second,
-                                                    ' for example "017" gives 0.17.
-                                                    .starttiming = Format(Decimal.Divide(CDec(TypeChangeCom.byte2str(Result1, 76, 3)), 100), "0.00")
+                                                    ' for example "017" gives 0.17. A blank field gives
+                                                    ' 0.00, which the ranking puts last as it does "-.--".
+                                                    .starttiming = Format(Decimal.Divide(CDec(Val(TypeChangeCom.byte2str(Result1, 76, 3))), 100), "0.00")
                                                 Else
                                                     ' These defaults are shared with the no-record
                                                     ' branch. "-.--" is deliberately non-numeric so that

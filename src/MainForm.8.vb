@@ -199,7 +199,7 @@ Partial Class MainForm
 
       Select Case nAutoModeIdx
         Case 0, 2
-          Dim wrkForm As New SelectKaisaibiForm(_Kaisaibi)
+          Using wrkForm As New SelectKaisaibiForm(_Kaisaibi)
           If wrkForm.ShowDialog(Me) = DialogResult.OK Then
             Dim nKaisaibi As String = wrkForm.GetKaisaiDate()
             ' An empty result leaves the current date and data unchanged.
@@ -229,9 +229,8 @@ Partial Class MainForm
             End If
 
           End If
-          ' ShowDialog does not dispose the form, so it is disposed here in both branches.
-          wrkForm.Dispose()
-          wrkForm = Nothing
+          ' ShowDialog does not dispose the form, so Using disposes it, also when the load throws.
+          End Using
 
         Case 1
           Dim wrkForm As New SelectKaisaibiKikanForm(_KaisaibiF, _KaisaibiT)

@@ -116,6 +116,10 @@ Public Class DialogTests
         AddRace(DAY, "01", 3, "1130", "0", boats, "AAABBB")
         AddRace(DAY, "01", 4, "1200", "0", boats)
         AddRace(DAY, "01", 5, "0850", "0", boats)
+        ' The day's first race has no meeting row, and its boat 1 a newly registered racer's blank record.
+        Exec("INSERT INTO FanTecho VALUES ('5007', '20262', @p0)", Space(200))
+        AddRace(DAY, "02", 1, "0840", "0", {"5007", "5002", "5003", "5004", "5005", "5006"})
+        Exec("DELETE FROM KaisaiInfo WHERE kaijyoNo='02'")
         OpenMain()
 
         Osusume(4)
