@@ -1,8 +1,5 @@
-Imports System.Data.OleDb
-Imports BlueDolphin2.MainForm
 Imports System.Data.SQLite
 Imports System.Text
-Imports C1.Win.C1FlexGrid
 
 Partial Friend Class MainForm
     Inherits Form

@@ -1,4 +1,3 @@
-Imports AppProgramAdmin
 Imports BoatRaceCom
 
 Partial Friend Class MainForm

@@ -1,11 +1,6 @@
 Option Explicit On
 Option Strict Off
 
-Imports BlueDolphin2.Consts
-Imports BlueDolphin2.ConstsDB
-Imports BlueDolphin2.ProcReport
-Imports BlueDolphin2.SystemLib
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
