@@ -29,7 +29,6 @@ Friend Class DataBaseMaintenanceForm
             ' 0.00 MB.
             For Each ptf As String In System.IO.Directory.GetFiles(DBManager.DataBasePath, "*." & DBManager.DATABASE_EXTENSION)
                 Dim pFi As FileInfo = New FileInfo(ptf)
-                Dim strsize() As String = {Path.GetFileName(ptf), FormatNumber((pFi.Length / 1024), 0) & " KB"}
 
                 sumCnt = sumCnt + 1
                 sumSize = sumSize + pFi.Length

@@ -226,7 +226,7 @@ Partial Friend Class MainForm
 
             For i = 1 To BoatRaceInfo.GetMaxKaijyoSu
                 Dim KaijyoNo = BoatRaceInfo.GetKaijyoNo(i)
-                If BoatRaceInfo.GetKaijyoNo(i) <> "" Then
+                If KaijyoNo <> "" Then
                     RegistryCom.SaveCurrentUserRegistry(REG_AUTOSET_COM_SUBKEY, "Kaijyo" & KaijyoNo, "0")
                 End If
             Next i
@@ -274,7 +274,7 @@ Partial Friend Class MainForm
             sql = "SELECT naiyo from FanTecho WHERE kikan=@kikan"
 
             Using cn As SQLiteConnection = DBManager.GetConnectDB()
-                Using da As New SQLiteDataAdapter(sql.ToString(), cn)
+                Using da As New SQLiteDataAdapter(sql, cn)
                     da.SelectCommand.Parameters.AddWithValue("@kikan", pKikan)
                     Using ds As New System.Data.DataTable()
                         Dim cnt As Integer
@@ -386,7 +386,7 @@ Partial Friend Class MainForm
             sql = "SELECT * from RaceInfo WHERE kaisaibi=@kaisaibi AND shinnyuHoho='1'"
 
             Using cn As SQLiteConnection = DBManager.GetConnectDB()
-                Using da As New SQLiteDataAdapter(sql.ToString(), cn)
+                Using da As New SQLiteDataAdapter(sql, cn)
                     da.SelectCommand.Parameters.AddWithValue("@kaisaibi", _Kaisaibi)
                     Using ds As New System.Data.DataTable()
                         da.Fill(ds)
@@ -430,7 +430,7 @@ Partial Friend Class MainForm
             sql = "SELECT * from KaisaiInfo WHERE kaisaibi=@kaisaibi AND (nichime='1' or saishubiFlg='1') and grade>='1'"
 
             Using cn As SQLiteConnection = DBManager.GetConnectDB()
-                Using da As New SQLiteDataAdapter(sql.ToString(), cn)
+                Using da As New SQLiteDataAdapter(sql, cn)
                     da.SelectCommand.Parameters.AddWithValue("@kaisaibi", _Kaisaibi)
                     Using ds As New System.Data.DataTable()
                         da.Fill(ds)
@@ -440,7 +440,7 @@ Partial Friend Class MainForm
                             '対象開催場1場の発売レース
                             sql = "SELECT * from RaceInfo WHERE kaisaibi=@kaisaibi AND kaijyoNo=@kaijyoNo ORDER BY raceNo ASC"
 
-                            Using da1 As New SQLiteDataAdapter(sql.ToString(), cn)
+                            Using da1 As New SQLiteDataAdapter(sql, cn)
                                 da1.SelectCommand.Parameters.AddWithValue("@kaisaibi", _Kaisaibi)
                                 da1.SelectCommand.Parameters.AddWithValue("@kaijyoNo", kaijyoNo)
                                 Using ds1 As New System.Data.DataTable()
@@ -488,7 +488,7 @@ Partial Friend Class MainForm
             sql = "SELECT DISTINCT kaijyoNo,raceNo FROM ShussoHyo WHERE kaisaibi=@kaisaibi AND kyubetsu='A1' AND motor2ritsu>=40.0"
 
             Using cn As SQLiteConnection = DBManager.GetConnectDB()
-                Using da As New SQLiteDataAdapter(sql.ToString(), cn)
+                Using da As New SQLiteDataAdapter(sql, cn)
                     da.SelectCommand.Parameters.AddWithValue("@kaisaibi", _Kaisaibi)
                     Using ds As New System.Data.DataTable()
                         da.Fill(ds)

@@ -626,11 +626,7 @@ Partial Friend Class MainForm
 
         Try
 
-            Dim tmpPath As String
-
-            tmpPath = "http://www.boatrace.jp"
-
-            WebCom.WebNavigate1(tmpPath)
+            WebCom.WebNavigate1("http://www.boatrace.jp")
 
         Catch ex As Exception
 

@@ -296,7 +296,6 @@ Partial Friend Class MainForm
     End Sub
 
     Private Function MoveRaceTab(ByVal forward As Boolean) As Boolean
-        Dim rc As RaceCell = RaceCellAt(raceGrid.Row, raceGrid.Col)
         Dim currentIndex As Integer = raceTabStops.FindIndex(Function(ts As Point) ts.X = raceGrid.Col AndAlso ts.Y = raceGrid.Row)
         ' Starting from a cell that is not a tab stop, forward begins at index 0 and backward at
         ' the last index.
@@ -304,8 +303,8 @@ Partial Friend Class MainForm
         Dim d As Integer = If(forward, 1, -1)
         For i As Integer = currentIndex + d To If(forward, raceTabStops.Count - 1, 0) Step d
             Dim ts As Point = raceTabStops(i)
-            Dim _rc As RaceCell = RaceCellAt(ts.Y, ts.X)
-            If _rc IsNot Nothing AndAlso _rc.Enabled Then
+            Dim rc As RaceCell = RaceCellAt(ts.Y, ts.X)
+            If rc IsNot Nothing AndAlso rc.Enabled Then
                 raceGrid.Select(ts.Y, ts.X)
                 Return True
             End If
@@ -355,7 +354,7 @@ Partial Friend Class MainForm
 
             sSQL = "SELECT * from KaisaiInfo WHERE kaisaibi=@kaisaibi ORDER BY kaijyoNo ASC"
             Using cn As SQLiteConnection = DBManager.GetConnectDB()
-                Using sqlDA As New SQLiteDataAdapter(sSQL.ToString, cn)
+                Using sqlDA As New SQLiteDataAdapter(sSQL, cn)
                     sqlDA.SelectCommand.Parameters.AddWithValue("@kaisaibi", If(pKaisaibi, ""))
                     Using dt As New DataTable
                         ' SQLの実行 - データテーブルへの取込み
@@ -410,7 +409,7 @@ Partial Friend Class MainForm
 
                             sSQL = "SELECT * from RaceInfo WHERE kaisaibi=@kaisaibi AND kaijyoNo=@kaijyoNo ORDER BY raceNo ASC"
                             wRaceSu_InKaisaijyo = 0
-                            Using sqlDA2 As New SQLiteDataAdapter(sSQL.ToString, cn)
+                            Using sqlDA2 As New SQLiteDataAdapter(sSQL, cn)
                                 sqlDA2.SelectCommand.Parameters.AddWithValue("@kaisaibi", If(pKaisaibi, ""))
                                 sqlDA2.SelectCommand.Parameters.AddWithValue("@kaijyoNo", wKaijyoNo)
                                 Using dt2 As New DataTable

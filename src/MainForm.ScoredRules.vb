@@ -375,20 +375,20 @@ Partial Friend Class MainForm
 				If BangumiInfo(rn).autoSelect = 1 Then
 
 					'締切時刻が○時○分以降か
-					If CStr(Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)) < saigo_So1 & saigo_So2 Then
+					If Mid(BangumiInfo(rn).denwaShimekiri, 9, 4) < saigo_So1 & saigo_So2 Then
 						BangumiInfo(rn).autoSelect = 0
 					Else
 
 						' The first race that passes becomes the reference for the spacing check.
 						If saigo_DenwaShimekiri = "" Then
-							saigo_DenwaShimekiri = CStr(Mid(BangumiInfo(rn).denwaShimekiri, 9, 4))
+							saigo_DenwaShimekiri = Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)
 						Else
 
 							'締切間隔が○分以上か
 							If (CInt(Mid(BangumiInfo(rn).denwaShimekiri, 9, 2)) * 60 + CInt(Mid(BangumiInfo(rn).denwaShimekiri, 11, 2)) - (CInt(Mid(saigo_DenwaShimekiri, 1, 2)) * 60 + CInt(Mid(saigo_DenwaShimekiri, 3, 2)))) < saigo_Byousu Then
 								BangumiInfo(rn).autoSelect = 0
 							Else
-								saigo_DenwaShimekiri = CStr(Mid(BangumiInfo(rn).denwaShimekiri, 9, 4))
+								saigo_DenwaShimekiri = Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)
 							End If
 						End If
 					End If
@@ -495,19 +495,19 @@ Partial Friend Class MainForm
 				If BangumiInfo(rn).autoSelect = 1 Then
 
 					'締切時刻が○時○分以降か
-					If CStr(Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)) < saigo_So1 & saigo_So2 Then
+					If Mid(BangumiInfo(rn).denwaShimekiri, 9, 4) < saigo_So1 & saigo_So2 Then
 						BangumiInfo(rn).autoSelect = 0
 					Else
 
 						If saigo_DenwaShimekiri = "" Then
-							saigo_DenwaShimekiri = CStr(Mid(BangumiInfo(rn).denwaShimekiri, 9, 4))
+							saigo_DenwaShimekiri = Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)
 						Else
 
 							'締切間隔が○分以上か
 							If (CInt(Mid(BangumiInfo(rn).denwaShimekiri, 9, 2)) * 60 + CInt(Mid(BangumiInfo(rn).denwaShimekiri, 11, 2)) - (CInt(Mid(saigo_DenwaShimekiri, 1, 2)) * 60 + CInt(Mid(saigo_DenwaShimekiri, 3, 2)))) < saigo_Byousu Then
 								BangumiInfo(rn).autoSelect = 0
 							Else
-								saigo_DenwaShimekiri = CStr(Mid(BangumiInfo(rn).denwaShimekiri, 9, 4))
+								saigo_DenwaShimekiri = Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)
 							End If
 						End If
 					End If

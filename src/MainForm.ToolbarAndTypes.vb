@@ -149,9 +149,7 @@ Partial Class MainForm
         If wrkForm.ShowDialog() = DialogResult.OK Then
 
           '自動モード ｲﾝﾃﾞｯｸｽ
-          Dim nAutoModeIdx As Integer = Me.ToolStripComboBoxAutoMode.SelectedIndex
-
-          Select Case nAutoModeIdx
+          Select Case Me.ToolStripComboBoxAutoMode.SelectedIndex
             ' Modes 0 and 2 work on the single date _Kaisaibi; mode 1 uses the range _KaisaibiF to
             ' _KaisaibiT.
             Case 0, 2
@@ -163,8 +161,7 @@ Partial Class MainForm
               '開催場一覧
               ReadKaisaiJyo(_Kaisaibi)
 
-              Dim nkikanCode As String = GetData.GetKikan(_Kaisaibi)
-              _Kikan = nkikanCode
+              _Kikan = GetData.GetKikan(_Kaisaibi)
               _MaxYoseiki = GetMaxYoseiki(_Kikan)
               ' A zero result means no data for this period code, so the code from GetBFKikan for
               ' the same date is tried once. _MaxYoseiki may still be 0 afterwards.
@@ -195,9 +192,7 @@ Partial Class MainForm
     Try
 
       '自動モード ｲﾝﾃﾞｯｸｽ
-      Dim nAutoModeIdx As Integer = Me.ToolStripComboBoxAutoMode.SelectedIndex
-
-      Select Case nAutoModeIdx
+      Select Case Me.ToolStripComboBoxAutoMode.SelectedIndex
         Case 0, 2
           Using wrkForm As New SelectKaisaibiForm(_Kaisaibi)
           If wrkForm.ShowDialog(Me) = DialogResult.OK Then
@@ -218,8 +213,7 @@ Partial Class MainForm
                 '開催場一覧
                 ReadKaisaiJyo(_Kaisaibi)
 
-                Dim nkikanCode As String = GetData.GetKikan(_Kaisaibi)
-                _Kikan = nkikanCode
+                _Kikan = GetData.GetKikan(_Kaisaibi)
                 _MaxYoseiki = GetMaxYoseiki(_Kikan)
                 If _MaxYoseiki = 0 Then
                   _Kikan = GetData.GetBFKikan(_Kaisaibi)
@@ -266,8 +260,7 @@ Partial Class MainForm
 
       'データの確認・読込
       ReadKaisaiJyo(_Kaisaibi)
-      Dim nkikanCode As String = GetData.GetKikan(_Kaisaibi)
-      _Kikan = nkikanCode
+      _Kikan = GetData.GetKikan(_Kaisaibi)
       _MaxYoseiki = GetMaxYoseiki(_Kikan)
       If _MaxYoseiki = 0 Then
         _Kikan = GetData.GetBFKikan(_Kaisaibi)
@@ -285,9 +278,7 @@ Partial Class MainForm
   Private Async Sub ToolStripComboBoxAutoMode_SelectedIndexChanged(sender As Object, e As EventArgs)
     Try
       '自動モード ｲﾝﾃﾞｯｸｽ
-      Dim nAutoModeIdx As Integer = Me.ToolStripComboBoxAutoMode.SelectedIndex
-
-      Select Case nAutoModeIdx
+      Select Case Me.ToolStripComboBoxAutoMode.SelectedIndex
         Case 0, 2
           Me.ToolStripButtonDate.Text = Mid(_Kaisaibi, 1, 4) & "年" & Mid(_Kaisaibi, 5, 2) & "月" & Mid(_Kaisaibi, 7, 2) & "日"
           cmdOsusumeCheckON.Visible = True
@@ -298,8 +289,7 @@ Partial Class MainForm
           '開催場一覧
           ReadKaisaiJyo(_Kaisaibi)
 
-          Dim nkikanCode As String = GetData.GetKikan(_Kaisaibi)
-          _Kikan = nkikanCode
+          _Kikan = GetData.GetKikan(_Kaisaibi)
           _MaxYoseiki = GetMaxYoseiki(_Kikan)
           If _MaxYoseiki = 0 Then
             _Kikan = GetData.GetBFKikan(_Kaisaibi)
