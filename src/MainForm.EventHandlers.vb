@@ -145,7 +145,7 @@ Partial Friend Class MainForm
             ' sender must be a RaceCell. Its Venue is used directly as an index into both arrays.
             Venue = CType(sender, RaceCell).Venue
 
-            ' Checking a venue enables and checks all 12 of its races. Unchecking it clears and
+            ' Checking a venue enables and checks all its races. Unchecking it clears and
             ' disables them. The race boxes therefore follow the venue box.
             If chkKaijyo(Venue).CheckState = CheckState.Checked Then
 
@@ -157,7 +157,7 @@ Partial Friend Class MainForm
                 Dim RaceNo As Integer
 
                 '関連するレースチェックボックスをチェックON
-                For RaceNo = 1 To 12
+                For RaceNo = 1 To BoatRaceInfo.GetMaxRaceSu
 
                     With chkRace(Venue, RaceNo)
                         .CheckState = CheckState.Checked
@@ -185,7 +185,7 @@ Partial Friend Class MainForm
                 Dim RaceNo As Integer
 
                 '関連するレースチェックボックスをチェックOFF
-                For RaceNo = 1 To 12
+                For RaceNo = 1 To BoatRaceInfo.GetMaxRaceSu
 
                     With chkRace(Venue, RaceNo)
                         .CheckState = CheckState.Unchecked
