@@ -12,7 +12,7 @@ Partial Class MainForm
         cmdAllCheckOFF = New Button()
         ToolStrip1 = New ToolStrip()
         ContextMenuStrip1 = New ContextMenuStrip(components)
-        ToolStripMenuItem1 = New ToolStripMenuItem()
+        ToolStripMenuItemLog = New ToolStripMenuItem()
         ToolStripButtonLoginSet = New ToolStripButton()
         ToolStripSeparator101 = New ToolStripSeparator()
         ToolStripButtonClose = New ToolStripButton()
@@ -87,15 +87,15 @@ Partial Class MainForm
         ' 
         ' ContextMenuStrip1
         ' 
-        ContextMenuStrip1.Items.AddRange(New ToolStripItem() {ToolStripMenuItem1})
+        ContextMenuStrip1.Items.AddRange(New ToolStripItem() {ToolStripMenuItemLog})
         ContextMenuStrip1.Name = "ContextMenuStrip1"
         ContextMenuStrip1.Size = New Size(93, 26)
         ' 
-        ' ToolStripMenuItem1
+        ' ToolStripMenuItemLog
         ' 
-        ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        ToolStripMenuItem1.Size = New Size(92, 22)
-        ToolStripMenuItem1.Text = "ログ"
+        ToolStripMenuItemLog.Name = "ToolStripMenuItemLog"
+        ToolStripMenuItemLog.Size = New Size(92, 22)
+        ToolStripMenuItemLog.Text = "ログ"
         ' 
         ' ToolStripButtonLoginSet
         ' 

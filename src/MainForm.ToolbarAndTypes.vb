@@ -7,7 +7,7 @@ Partial Class MainForm
   ''' <summary>
   ''' ログフォルダを開く
   ''' </summary>
-  Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
+  Private Sub ToolStripMenuItemLog_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemLog.Click
     Try
       Dim logDirPath As String = LogCom.GetLogDirPath()
       ' A missing folder gets a message instead of an opener failure.

@@ -43,7 +43,7 @@ Partial Friend Class MainForm
     Friend WithEvents lblAutoSetMsg As System.Windows.Forms.Label
     Friend WithEvents ToolStripButtonDataExport As System.Windows.Forms.ToolStripButton
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemLog As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator105 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripButtonDataImport As System.Windows.Forms.ToolStripButton
 

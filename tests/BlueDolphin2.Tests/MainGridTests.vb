@@ -129,10 +129,10 @@ Public Class MainGridTests
     <Fact>
     Public Sub LogMenuOpensTheLogFolderOrSaysThereIsNone()
         Dim form As MainForm = OpenPeriodWindow()
-        Ui.Run(Sub() CType(Field(form, "ToolStripMenuItem1"), ToolStripMenuItem).PerformClick())
+        Ui.Run(Sub() CType(Field(form, "ToolStripMenuItemLog"), ToolStripMenuItem).PerformClick())
         Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("データフォルダがありません。")))
         AppProgramAdmin.LogCom.LogFileWrite("test")
-        Ui.Run(Sub() CType(Field(form, "ToolStripMenuItem1"), ToolStripMenuItem).PerformClick())
+        Ui.Run(Sub() CType(Field(form, "ToolStripMenuItemLog"), ToolStripMenuItem).PerformClick())
         Assert.True(WaitOpened(AppProgramAdmin.LogCom.GetLogDirPath()))
         Ui.Run(Sub() form.Close())
     End Sub
