@@ -71,7 +71,7 @@ Friend Class AppInitForm
     ''' <remarks></remarks>
     Private Async Sub AppInitForm_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Try
-            Dim ksFrm As MainForm
+            Dim mainFrm As MainForm
 
 
             'プログレスバーフォームオープン
@@ -174,17 +174,17 @@ Friend Class AppInitForm
             LblMsg.Refresh()
             LblMsg.Text = "開催情報を準備中…"
             LblMsg.Refresh()
-            ksFrm = New MainForm(dtString)
+            mainFrm = New MainForm(dtString)
 
 
             Try
-                ksFrm.PrepareStartup()
+                mainFrm.PrepareStartup()
                 ' Hide before ShowDialog so the splash is not left visible. ShowDialog blocks
                 ' until the main window closes, and then the outer Finally closes this form.
                 Hide()
-                ksFrm.ShowDialog()
+                mainFrm.ShowDialog()
             Finally
-                ksFrm.Dispose()
+                mainFrm.Dispose()
             End Try
 
 

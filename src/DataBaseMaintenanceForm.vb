@@ -55,7 +55,7 @@ Friend Class DataBaseMaintenanceForm
 
     End Sub
 
-    Private Sub frmDataBaseMaintenance_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub DataBaseMaintenanceForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
 
             Me.Icon = My.Resources.SoftIcon

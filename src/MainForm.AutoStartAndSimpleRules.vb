@@ -22,13 +22,13 @@ Partial Friend Class MainForm
             Dim DirPath As String
             '共有ソフト等フォルダから取得
             Dim DefURL As String
-            Dim response As System.Net.WebClient
+            Dim client As System.Net.WebClient
             Dim stream As System.IO.Stream
             Dim sr As System.IO.StreamReader
             Dim ex As System.Net.WebException
             Dim strYosoku As String
             Dim DefURL2 As String
-            Dim response2 As System.Net.WebClient
+            Dim client2 As System.Net.WebClient
             Dim stream2 As System.IO.Stream
             Dim sr2 As System.IO.StreamReader
             Dim strYosoku2 As String
@@ -98,13 +98,13 @@ Partial Friend Class MainForm
                 strYosoku = ""
                 Try
                     DefURL = PATTERN_FOLDER_URL & "p" & PatternID.ToString.PadLeft(3, "0"c) & ".ref"
-                    response = New System.Net.WebClient
+                    client = New System.Net.WebClient
                     'ヘッダーの設定
-                    response.Headers.Add(WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_VALUE)
-                    response.Headers.Add(WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_VALUE)
+                    client.Headers.Add(WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_VALUE)
+                    client.Headers.Add(WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_VALUE)
 
                     'データ(HTMLファイル)のダウンロード
-                    stream = response.OpenRead(DefURL)
+                    stream = client.OpenRead(DefURL)
                     '内容を取得するためにStreamReaderオブジェクトを作成する
                     sr = New System.IO.StreamReader(stream)
                     strYosoku = Mid(sr.ReadToEnd, 1, 1)
@@ -114,7 +114,7 @@ Partial Friend Class MainForm
                     stream.Close()
                     stream.Dispose()
                     '後始末
-                    response.Dispose()
+                    client.Dispose()
 
                 Catch ex
                     MsgBoxTop("お勧め設定のダウンロードでエラーが発生しました。（１）" & vbCr & vbCr & ex.Message, APP_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Stop, MessageBoxDefaultButton.Button1)
@@ -125,13 +125,13 @@ Partial Friend Class MainForm
                     Try
                         '対象パターンのレース設定項目
                         DefURL2 = PATTERN_FOLDER_URL & "p" & PatternID.ToString.PadLeft(3, "0"c) & "_" & strYosoku & ".par"
-                        response2 = New System.Net.WebClient
+                        client2 = New System.Net.WebClient
                         'ヘッダーの設定
-                        response2.Headers.Add(WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_VALUE)
-                        response2.Headers.Add(WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_VALUE)
+                        client2.Headers.Add(WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_USER_AGENT_HEADERS_VALUE)
+                        client2.Headers.Add(WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_NAME, WebCtl.WEBCTL_CLIENT_CONTENT_TYPE_HEADERS_VALUE)
 
                         'データ(HTMLファイル)のダウンロード
-                        stream2 = response2.OpenRead(DefURL2)
+                        stream2 = client2.OpenRead(DefURL2)
                         '内容を取得するためにStreamReaderオブジェクトを作成する
                         sr2 = New System.IO.StreamReader(stream2)
                         strYosoku2 = sr2.ReadToEnd
@@ -141,7 +141,7 @@ Partial Friend Class MainForm
                         stream2.Close()
                         stream2.Dispose()
                         '後始末
-                        response2.Dispose()
+                        client2.Dispose()
 
                         strYosokuG = Split(strYosoku2, ":")
                         Max = UBound(strYosokuG)
@@ -180,13 +180,13 @@ Partial Friend Class MainForm
                 End If
             End If
 
-            Dim end_kaisaijyoNum As Integer: end_kaisaijyoNum = 0
+            Dim checkedKaijyoCount As Integer = 0
             For i = 1 To BoatRaceInfo.GetMaxKaijyoSu
                 If chkKaijyo(i).CheckState = System.Windows.Forms.CheckState.Checked Then
-                    end_kaisaijyoNum = end_kaisaijyoNum + 1
+                    checkedKaijyoCount = checkedKaijyoCount + 1
                 End If
             Next i
-            If end_kaisaijyoNum = 0 Then
+            If checkedKaijyoCount = 0 Then
                 MsgBoxTop("自動運転する開催場を１つ以上選択してください", APP_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                 Exit Sub
             End If
@@ -246,13 +246,13 @@ Partial Friend Class MainForm
             End Select
 
             '下記からフォーム処理
-            Dim objForm1 As AutoForm
-            objForm1 = New AutoForm(KaisaibiF, KaisaibiT)
+            Dim frmAuto As AutoForm
+            frmAuto = New AutoForm(KaisaibiF, KaisaibiT)
             Me.Visible = False
-            objForm1.ShowDialog()
+            frmAuto.ShowDialog()
             Me.Visible = True
-            objForm1.Dispose()
-            objForm1 = Nothing
+            frmAuto.Dispose()
+            frmAuto = Nothing
             System.Windows.Forms.Application.DoEvents()
 
         Catch ex As Exception

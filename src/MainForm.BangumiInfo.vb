@@ -252,11 +252,11 @@ Partial Friend Class MainForm
                                                     ' text is first encoded as Shift-JIS bytes. Counting
                                                     ' characters would shift every offset after any
                                                     ' double-byte character.
-                                                    Dim Result1 As Byte() =
+                                                    Dim naiyoBytes As Byte() =
                                                         Encoding.GetEncoding("shift-jis").GetBytes(
                                                             dt2.Rows(0)("naiyo"))
-                                                    .sex = TypeChangeCom.byte2str(Result1, 45, 1)
-                                                    .noryokuShisu = TypeChangeCom.byte2str(Result1, 167, 2)
+                                                    .sex = TypeChangeCom.byte2str(naiyoBytes, 45, 1)
+                                                    .noryokuShisu = TypeChangeCom.byte2str(naiyoBytes, 167, 2)
 
                                                     ' A blank ability index becomes "00" so that CDec in
                                                     ' the ranking and in noryokuChiB does not fail.
@@ -264,15 +264,15 @@ Partial Friend Class MainForm
                                                         .noryokuShisu = "00"
                                                     End If
 
-                                                    .yoseiki = TypeChangeCom.byte2str(Result1, 196, 3)
+                                                    .yoseiki = TypeChangeCom.byte2str(naiyoBytes, 196, 3)
                                                     ' These four digits hold hundredths, for example
                                                     ' "0650" gives 6.50. A blank field, as for a newly
                                                     ' registered racer, gives 0.00.
-                                                    .zenkokuKibShoRitsu = Format(Decimal.Divide(CDec(Val(TypeChangeCom.byte2str(Result1, 55, 4))), 100), "0.00")
+                                                    .zenkokuKibShoRitsu = Format(Decimal.Divide(CDec(Val(TypeChangeCom.byte2str(naiyoBytes, 55, 4))), 100), "0.00")
                                                     ' These three digits hold hundredths of a second,
                                                     ' for example "017" gives 0.17. A blank field gives
                                                     ' 0.00, which the ranking puts last as it does "-.--".
-                                                    .starttiming = Format(Decimal.Divide(CDec(Val(TypeChangeCom.byte2str(Result1, 76, 3))), 100), "0.00")
+                                                    .starttiming = Format(Decimal.Divide(CDec(Val(TypeChangeCom.byte2str(naiyoBytes, 76, 3))), 100), "0.00")
                                                 Else
                                                     ' These defaults are shared with the no-record
                                                     ' branch. "-.--" is deliberately non-numeric so that

@@ -31,7 +31,7 @@ Partial Friend Class MainForm
 
     End Sub
     '----------------------------------------------------------------------------
-    '　機能：神栄リーグ判定
+    '　機能：新鋭リーグ判定
     '　引数：STRING    - (I ) 開催場（Array値）
     '　　　：STRING    - (I ) R（Array値）
     '　戻値：INTEGER

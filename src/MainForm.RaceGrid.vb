@@ -67,21 +67,21 @@ Partial Friend Class MainForm
                 totalWidth += .Cols(colIdx).Width
             Next
             Dim totalHeight As Integer = 0
-            Dim sampleFont = New Font(FONT_FAMILY_TOP_TITLE, FONT_SIZE_TOP_TITLE, FONT_STYLE_TOP_TITLE)
-            .Font = sampleFont
+            Dim gridFont = New Font(FONT_FAMILY_TOP_TITLE, FONT_SIZE_TOP_TITLE, FONT_STYLE_TOP_TITLE)
+            .Font = gridFont
             raceCaptionPainter = New Label With {
-                .Font = sampleFont,
+                .Font = gridFont,
                 .TextAlign = ContentAlignment.MiddleCenter
             }
             raceLinkPainter = New LinkLabel With {
-                .Font = sampleFont,
+                .Font = gridFont,
                 .TextAlign = ContentAlignment.MiddleCenter
             }
             ' Under Mono a LinkLabel lays out its text only once it has a handle, and DrawToBitmap
             ' does not create one.
             raceLinkPainter.CreateControl()
             raceCheckPainter = New CheckBox With {
-                .Font = sampleFont,
+                .Font = gridFont,
                 .TextAlign = ContentAlignment.MiddleCenter,
                 .Padding = New Padding(3, 0, 0, 0)
             }
@@ -98,7 +98,7 @@ Partial Friend Class MainForm
                     With raceCheckPainter
                         .Dispose()
                     End With
-                    sampleFont.Dispose()
+                    gridFont.Dispose()
                 End Sub
             For rowIdx As Integer = 0 To .Rows.Count - 1
                 ' R2 is the row's offset inside its band. Offset 1 is the title and 2 the day
@@ -124,21 +124,21 @@ Partial Friend Class MainForm
                 ' last row.
                 Dim R As Integer = ((i - 1) \ GRID_ITEM_COUNT_H) * (GRID_ROWS_HALF + 1)
                 Dim C As Integer = ((i - 1) Mod GRID_ITEM_COUNT_H) * GRID_COLS_PER_ITEM + 1
-                Dim FCD As String = i.ToString("00")
+                Dim kaijyoNo As String = i.ToString("00")
                 ' The title, day text and venue box span the label, gap and check columns.
                 For Each mergeRow As Integer In New Integer() {1, 2, 4}
                     .MergedRanges.Add(.GetCellRange(R + mergeRow, C, R + mergeRow, C + 2))
                 Next
-                lblInfo1(i) = SetRaceCell(R + 1, C, RaceCellKind.Link, i, 0, FCD & "#:" & AppProgramAdmin.BoatRaceInfo.GetKaijyoName(FCD))
+                lblInfo1(i) = SetRaceCell(R + 1, C, RaceCellKind.Link, i, 0, kaijyoNo & "#:" & AppProgramAdmin.BoatRaceInfo.GetKaijyoName(kaijyoNo))
                 lblInfo2(i) = SetRaceCell(R + 2, C, RaceCellKind.Link, i, -1, "")
                 chkKaijyo(i) = SetRaceCell(R + 4, C, RaceCellKind.CheckBox, i, 0, "")
                 AddHandler chkKaijyo(i).CheckStateChanged, AddressOf chkKaijyo_CheckStateChanged
                 For j As Integer = 1 To maxRaceSu
-                    ' C2 holds a row index, and each race takes every second row from offset 6.
-                    Dim C2 As Integer = R + 6 + (j - 1) * 2
-                    lblRace(i, j) = SetRaceCell(C2, C, RaceCellKind.Caption, i, j, j.ToString)
+                    ' Each race takes every second row from offset 6.
+                    Dim raceRow As Integer = R + 6 + (j - 1) * 2
+                    lblRace(i, j) = SetRaceCell(raceRow, C, RaceCellKind.Caption, i, j, j.ToString)
                     ' Race boxes start disabled, and tab and click skip disabled cells.
-                    chkRace(i, j) = SetRaceCell(C2, C + 2, RaceCellKind.CheckBox, i, j, "")
+                    chkRace(i, j) = SetRaceCell(raceRow, C + 2, RaceCellKind.CheckBox, i, j, "")
                     chkRace(i, j).Enabled = False
                     AddHandler chkRace(i, j).CheckStateChanged, AddressOf chkRace_CheckStateChanged
                 Next
@@ -462,11 +462,11 @@ Partial Friend Class MainForm
     Private Sub ShowFrmMsgCom()
         Try
             ' 通常メッセージ画面を出力
-            Dim theCh As New InformationForm
-            theCh.ShowDialog()
+            Dim frmMsg As New InformationForm
+            frmMsg.ShowDialog()
             ' A form shown with ShowDialog is not disposed when it closes.
-            theCh.Dispose()
-            theCh = Nothing
+            frmMsg.Dispose()
+            frmMsg = Nothing
             ' This lets the main form repaint after the dialog closes.
             Application.DoEvents()
         Catch ex As Exception
@@ -477,10 +477,10 @@ Partial Friend Class MainForm
     Private Sub ShowFrmMsgPay()
         Try
             ' メッセージ画面を出力
-            Dim theCh As New MsgTokusen1Form
-            theCh.ShowDialog()
-            theCh.Dispose()
-            theCh = Nothing
+            Dim frmMsg As New MsgTokusen1Form
+            frmMsg.ShowDialog()
+            frmMsg.Dispose()
+            frmMsg = Nothing
             Application.DoEvents()
         Catch ex As Exception
             Call AppProgramAdmin.Exception_Shori(ex)
@@ -490,10 +490,10 @@ Partial Friend Class MainForm
     Private Sub ShowFrmMsgSecret()
         Try
             ' メッセージ画面を出力
-            Dim theCh As New MsgTokusen2Form
-            theCh.ShowDialog()
-            theCh.Dispose()
-            theCh = Nothing
+            Dim frmMsg As New MsgTokusen2Form
+            frmMsg.ShowDialog()
+            frmMsg.Dispose()
+            frmMsg = Nothing
             Application.DoEvents()
         Catch ex As Exception
             Call AppProgramAdmin.Exception_Shori(ex)

@@ -25,10 +25,10 @@ Partial Friend Class MainForm
 
 			Dim saigo_So1 As String
 			Dim saigo_So2 As String
-			Dim saigo_Byousu As Integer
+			Dim saigo_Funsu As Integer
 			Dim saigo_DenwaShimekiri As String
 
-			Dim nogarashiCount As Integer
+			Dim a1Count As Integer
 
 			Dim hiCount, calcCount As Integer
 
@@ -337,13 +337,13 @@ Partial Friend Class MainForm
 
 						'競争力ランク
 						'A1が3艇以上ならはじく
-						nogarashiCount = 0
+						a1Count = 0
 						For bn As Integer = 1 To 6
 							If BangumiInfo(rn).ShussoHyoInfo(bn).kyubetsu = "A1" Then
-								nogarashiCount = nogarashiCount + 1
+								a1Count = a1Count + 1
 							End If
 						Next
-						If nogarashiCount >= 3 Then
+						If a1Count >= 3 Then
 							BangumiInfo(rn).autoSelect = 0
 						Else
 							'1、2位がA1である
@@ -366,7 +366,7 @@ Partial Friend Class MainForm
 			saigo_So1 = "09"
 			saigo_So2 = "00"
 
-			saigo_Byousu = 25
+			saigo_Funsu = 25
 
 			saigo_DenwaShimekiri = ""
 
@@ -385,7 +385,7 @@ Partial Friend Class MainForm
 						Else
 
 							'締切間隔が○分以上か
-							If (CInt(Mid(BangumiInfo(rn).denwaShimekiri, 9, 2)) * 60 + CInt(Mid(BangumiInfo(rn).denwaShimekiri, 11, 2)) - (CInt(Mid(saigo_DenwaShimekiri, 1, 2)) * 60 + CInt(Mid(saigo_DenwaShimekiri, 3, 2)))) < saigo_Byousu Then
+							If (CInt(Mid(BangumiInfo(rn).denwaShimekiri, 9, 2)) * 60 + CInt(Mid(BangumiInfo(rn).denwaShimekiri, 11, 2)) - (CInt(Mid(saigo_DenwaShimekiri, 1, 2)) * 60 + CInt(Mid(saigo_DenwaShimekiri, 3, 2)))) < saigo_Funsu Then
 								BangumiInfo(rn).autoSelect = 0
 							Else
 								saigo_DenwaShimekiri = Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)
@@ -431,7 +431,7 @@ Partial Friend Class MainForm
 
 			Dim saigo_So1 As String
 			Dim saigo_So2 As String
-			Dim saigo_Byousu As Integer
+			Dim saigo_Funsu As Integer
 			Dim saigo_DenwaShimekiri As String
 
 			' Races are stored from index 1. Every race is reset first so that a flag left over
@@ -486,7 +486,7 @@ Partial Friend Class MainForm
 
 			' This spacing is 15 minutes, looser than the 25 used by OsusumeRace4. The check
 			' itself is the same.
-			saigo_Byousu = 15
+			saigo_Funsu = 15
 
 			saigo_DenwaShimekiri = ""
 
@@ -504,7 +504,7 @@ Partial Friend Class MainForm
 						Else
 
 							'締切間隔が○分以上か
-							If (CInt(Mid(BangumiInfo(rn).denwaShimekiri, 9, 2)) * 60 + CInt(Mid(BangumiInfo(rn).denwaShimekiri, 11, 2)) - (CInt(Mid(saigo_DenwaShimekiri, 1, 2)) * 60 + CInt(Mid(saigo_DenwaShimekiri, 3, 2)))) < saigo_Byousu Then
+							If (CInt(Mid(BangumiInfo(rn).denwaShimekiri, 9, 2)) * 60 + CInt(Mid(BangumiInfo(rn).denwaShimekiri, 11, 2)) - (CInt(Mid(saigo_DenwaShimekiri, 1, 2)) * 60 + CInt(Mid(saigo_DenwaShimekiri, 3, 2)))) < saigo_Funsu Then
 								BangumiInfo(rn).autoSelect = 0
 							Else
 								saigo_DenwaShimekiri = Mid(BangumiInfo(rn).denwaShimekiri, 9, 4)
