@@ -3,7 +3,7 @@ Imports System.Data.SQLite
 Imports System.Reflection
 Imports BlueDolphin2
 
-''' <summary>J15: the automatic run (AutoForm in modes 1, 2, 3) with the settings AutoStart saves; J14: 収支表.</summary>
+''' <summary>The automatic run (AutoForm in modes 1, 2, 3) with the settings AutoStart saves, and 収支表.</summary>
 Public Class AutoRunTests
 
     Public Sub New()

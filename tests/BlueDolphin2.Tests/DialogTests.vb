@@ -2,7 +2,7 @@ Imports System.Data.SQLite
 Imports System.Reflection
 Imports BlueDolphin2
 
-''' <summary>J5, J6, J9, J10, J11, J13: the dialogs MainForm opens, through MainForm's own handlers.</summary>
+''' <summary>The recommended races, the date, the mode and the settings dialogs MainForm opens, through MainForm's own handlers.</summary>
 Public Class DialogTests
     Implements IDisposable
 
@@ -84,7 +84,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub J5_Rule1PicksFixedEntryRacesWithAVeteranAndSaysWhenNoneQualifies()
+    Public Sub Rule1PicksFixedEntryRacesWithAVeteranAndSaysWhenNoneQualifies()
         AddRacer("4001", "50", "120")
         AddRacer("4002", "50", "100")
         Dim young() As String = {"4001", "4001", "4001", "4001", "4001", "4001"}
@@ -106,7 +106,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub J5_Rule4PicksOpenRacesAfterNineSpacedByDeadline()
+    Public Sub Rule4PicksOpenRacesAfterNineSpacedByDeadline()
         Dim boats() As String = {"5001", "5002", "5003", "5004", "5005", "5006"}
         For n As Integer = 1 To 6
             AddRacer(boats(n - 1), (80 - 10 * n).ToString(), "100")
@@ -129,7 +129,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub J6_DateButtonAndModeCombo()
+    Public Sub DateButtonAndModeCombo()
         AddRace(DAY, "01", 1, "1030", "0", {"1", "2", "3", "4", "5", "6"})
         AddRace("20261216", "02", 1, "1030", "0", {"1", "2", "3", "4", "5", "6"})
         OpenMain()
@@ -169,7 +169,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub J9_AutoSetChangeStoresThePlanAndUpdatesTheLabel()
+    Public Sub AutoSetChangeStoresThePlanAndUpdatesTheLabel()
         OpenMain()
         Answer(Of AutoSetConfirmForm)(Sub(f)
                                           f.rdoPlanJibun.Checked = True
@@ -195,7 +195,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub J10_J11_J13_SettingsAreStoredShownAgainAndKeptOnCancel()
+    Public Sub MailLoginAndDepositSettingsAreStoredShownAgainAndKeptOnCancel()
         OpenMain()
         Answer(Of MailSetForm)(Sub(f)
                                    f.chkMailFlg.Checked = True

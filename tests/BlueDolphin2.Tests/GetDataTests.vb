@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Reflection
 Imports BlueDolphin2
 
-''' <summary>J2, J7, J8: the day's data from the data server into the database and onto the main window.</summary>
+''' <summary>The day's data from the data server into the database and onto the main window.</summary>
 Public Class GetDataTests
 
     Private Const DAY As String = "20250703"

@@ -1,6 +1,6 @@
 Imports BlueDolphin2
 
-''' <summary>J1: the licence dialog's check against the licence server.</summary>
+''' <summary>The licence dialog's check against the licence server.</summary>
 Public Class LicenseTests
 
     Public Sub New()

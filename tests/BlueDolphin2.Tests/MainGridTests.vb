@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports BlueDolphin2
 
 ''' <summary>
-''' J3, J4, J19, J20, J21: the venue/race grid of the main window, its buttons, the browser and log
+''' The venue/race grid of the main window, its buttons, the browser and log
 ''' folder links, and the error report, through MainForm's own handlers.
 ''' </summary>
 Public Class MainGridTests

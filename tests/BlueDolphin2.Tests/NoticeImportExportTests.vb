@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Data.SQLite
 Imports BlueDolphin2
 
-''' <summary>J16 お知らせ / 情報１ / 情報２, J17 データ取込, J18 データ出力, J12 入出金残高照会: the forms opened directly.</summary>
+''' <summary>お知らせ / 情報１ / 情報２, データ取込, データ出力 and 入出金残高照会: the forms opened directly.</summary>
 Public Class NoticeImportExportTests
 
     Public Sub New()
@@ -32,7 +32,7 @@ Public Class NoticeImportExportTests
     End Function
 
     <Fact>
-    Public Sub J16_NoticeFormsShowTheServedTextOrANote()
+    Public Sub NoticeFormsShowTheServedTextOrANote()
         Dim app As String = Path.Combine(TestEnv.DataDir, "kyotei", "app", "bluedolphin2")
         Directory.CreateDirectory(Path.Combine(app, "msg_tokusen1"))
         File.WriteAllText(Path.Combine(app, "msg_com", "com.msg"), "共通のお知らせ" & vbLf & "二行目")
@@ -61,7 +61,7 @@ Public Class NoticeImportExportTests
     End Sub
 
     <Fact>
-    Public Sub J17_DataImportLoadsTheCheckedDay()
+    Public Sub DataImportLoadsTheCheckedDay()
         Dim dayDir As String = Path.Combine(TestEnv.DataDir, "kyotei", "data", "bangumi", "20260105")
         Directory.CreateDirectory(dayDir)
         Dim tsv = Sub(table As String, text As String) File.WriteAllText(Path.Combine(dayDir, table & ".tsv"), Replace(text, " ", vbTab))
@@ -89,7 +89,7 @@ Public Class NoticeImportExportTests
     End Sub
 
     <Fact>
-    Public Sub J18_DataExportWritesTheDaysRowsAsTsv()
+    Public Sub DataExportWritesTheDaysRowsAsTsv()
         Exec("INSERT INTO KaisaiInfo VALUES ('20261216', '01', 'SG', '1', NULL, '出力杯'), ('20261217', '01', 'SG', '2', NULL, '翌日')")
         Exec("INSERT INTO ShussoHyo (kaisaibi, kaijyoNo, raceNo, teiban, senshuMei, zenkokuShoritsu) VALUES ('20261216', '01', 1, 1, '出力太郎', 6.5)")
         Exec("INSERT INTO RaceKekka VALUES ('20261216', '01', 1, '1', '1-2-3', 1230)")
@@ -111,7 +111,7 @@ Public Class NoticeImportExportTests
     End Sub
 
     <Fact>
-    Public Sub J12_BalanceFormDepositsAndSettlesWithTheSavedAccount()
+    Public Sub BalanceFormDepositsAndSettlesWithTheSavedAccount()
         Dim f As NyuShukkinZandakaForm = Open(Function() New NyuShukkinZandakaForm())
         Assert.True(Ui.WaitFor(Function() Ui.Messages.Count > 0))
         Assert.Equal({"加入者番号を入力してください。"}, Ui.Messages)
